@@ -60,6 +60,8 @@ Public Class sSqlStatement
     ''' </summary>
     Private Sub CreateSqlStatement(ByVal dateStart As DateTime, ByVal dateEnd As DateTime, Optional ByVal bIncludeChannel As Boolean = False)
 
+        _bIncludeChannel = bIncludeChannel
+
         ' Empty, '0' and NULL TTB numbers all give the same zero-filled placeholder.
         _sSqlStatement = "SELECT " & vbNewLine & _
                         vbTab & "  oh.order_num AS 'NUM_INVOICE'" & vbNewLine & _
@@ -144,7 +146,7 @@ Public Class sSqlStatement
                         vbTab & vbTab & vbTab & "   REPLACE(" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "REPLACE(" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & " REPLACE((CASE m.type WHEN '7' THEN multi_bot_size.value ELSE custom_bottle_size_values.value END)," & vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & "  '1',''),'2',''),'3',''),'4',''),'5',''),'6',''),'7',''),'8',''),'9',''),'0',''),'.',''))) AS 'BOT_UNIT'" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & "  '1',''),'2',''),'3',''),'4',''),'5',''),'6',''),'7',''),'8',''),'9',''),'0',''),'.','')) AS 'BOT_UNIT'" & vbNewLine & _
                         vbTab & ",  CAST(" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "(oi.base_price - " & vbNewLine & _
                         vbNewLine & _
