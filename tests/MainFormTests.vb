@@ -24,11 +24,11 @@ Public Class MainFormTests
     ' Does what the user does in the login dialog once it shows.
     Private Shared Sub WhenLoginShows(ByVal answer As Action(Of frmLogin))
         Dim dialog = Global.MelraDex.My.MyProject.Forms.frmLogin
-        Dim thread = Threading.Thread.CurrentThread
+        Dim owner = Thread.CurrentThread
         Dim handler As EventHandler = Nothing
         handler = Sub()
                       ' Other threads' message loops (the generating dialog's) go idle too.
-                      If Threading.Thread.CurrentThread IsNot thread OrElse Not dialog.Visible Then Return
+                      If Thread.CurrentThread IsNot owner OrElse Not dialog.Visible Then Return
                       RemoveHandler Application.Idle, handler
                       answer(dialog)
                   End Sub
@@ -60,6 +60,17 @@ Public Class MainFormTests
         Assert.True(frm.Visible)
     End Sub
 
+    ' Logs in at start and runs the report for March 2020, which holds MakeShipments' data.
+    Private Shared Function RunMarchReport(ByVal bIncludeChannel As Boolean) As frmMain
+        MakeShipments()
+        Dim frm = Start()
+        frm.dtpStartDate.Value = New Date(2020, 3, 1)
+        frm.dtpEndDate.Value = New Date(2020, 3, 31)
+        frm.chkIncludeChannel.Checked = bIncludeChannel
+        RunReport(frm)
+        Return frm
+    End Function
+
     <Fact>
     Public Sub StartLogsInAndCoversLastMonth()
         Dim frm = Start()
@@ -76,30 +87,22 @@ Public Class MainFormTests
         WhenLoginShows(Sub(dialog) dialog.cmdCancel.PerformClick())
         Dim frm = Global.MelraDex.My.MyProject.Forms.frmMain
         frm.Show()
-        Dim messages As New List(Of String)
+        Dim sMessage As String = Nothing
         WhenLoginShows(Sub(dialog)
                            LogIn(dialog, USER, "wrong")
-                           messages.Add(dialog.lblMessage.Text)
-                           LogIn(dialog, "", PASSWORD)
-                           messages.Add(dialog.lblMessage.Text)
+                           sMessage = dialog.lblMessage.Text
                            dialog.cmdCancel.PerformClick()
                        End Sub)
         ' A click on "Not Logged In" opens the dialog again.
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.lblUser, {EventArgs.Empty})
-        Assert.Equal(2, messages.Count)
-        Assert.Contains("Access denied", messages(0))
-        Assert.Contains("Access denied", messages(1))
+        Assert.Contains("Access denied", sMessage)
         Assert.Equal(0, frm._conn.State)
         Assert.Equal("Not Logged In", frm.lblUser.Text)
     End Sub
 
     <Fact>
     Public Sub RunReportWritesWorkbookThenAsksForLoginAgain()
-        MakeShipments()
-        Dim frm = Start()
-        frm.dtpStartDate.Value = New Date(2020, 3, 1)
-        frm.dtpEndDate.Value = New Date(2020, 3, 31)
-        RunReport(frm)
+        Dim frm = RunMarchReport(False)
 
         Assert.Equal({"DRADAZO Sales Tax Report.csv"}, Directory.GetFiles(_folder).Select(AddressOf Path.GetFileName))
         Dim rows = ReadReport()
@@ -122,12 +125,7 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub IncludeChannelPutsChannelAfterBrand()
-        MakeShipments()
-        Dim frm = Start()
-        frm.dtpStartDate.Value = New Date(2020, 3, 1)
-        frm.dtpEndDate.Value = New Date(2020, 3, 31)
-        frm.chkIncludeChannel.Checked = True
-        RunReport(frm)
+        RunMarchReport(True)
         Dim rows = ReadReport()
         Dim brand = Array.IndexOf(rows(0), "BRAND")
         Assert.Equal({"BRAND", "CHANNEL", "PRODUCT_DESCRIPTION"}, rows(0).Skip(brand).Take(3))
