@@ -13,10 +13,13 @@ Public Class frmMain
         Me.Hide()
         BackgroundWorker1.RunWorkerAsync()
         ' begin tasks
-        Generate()
-        ' Raised after Generate returns, including when it exits early without a connection.
-        RaiseEvent StatusChange(True)
-        Me.Show()
+        Try
+            Generate()
+        Finally
+            ' Raised after Generate returns or fails, including when it exits early without a connection.
+            RaiseEvent StatusChange(True)
+            Me.Show()
+        End Try
 
     End Sub
 

@@ -48,14 +48,18 @@ Public Class MainFormTests
         Return frm
     End Function
 
-    ' Run Report, then wait for the generating dialog to close and BackgroundWorker1 to be free.
+    ' Run Report, then wait for the generating dialog to close and BackgroundWorker1 to be free,
+    ' also when the run fails.
     Private Shared Sub RunReport(ByVal frm As frmMain)
-        frm.cmdRun.PerformClick()
-        Dim deadline = Date.Now.AddSeconds(20)
-        While frm.BackgroundWorker1.IsBusy AndAlso Date.Now < deadline
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
+        Try
+            frm.cmdRun.PerformClick()
+        Finally
+            Dim deadline = Date.Now.AddSeconds(20)
+            While frm.BackgroundWorker1.IsBusy AndAlso Date.Now < deadline
+                Application.DoEvents()
+                Thread.Sleep(10)
+            End While
+        End Try
         Assert.False(frm.BackgroundWorker1.IsBusy)
         Assert.True(frm.Visible)
     End Sub
@@ -130,6 +134,17 @@ Public Class MainFormTests
         Dim brand = Array.IndexOf(rows(0), "BRAND")
         Assert.Equal({"BRAND", "CHANNEL", "PRODUCT_DESCRIPTION"}, rows(0).Skip(brand).Take(3))
         Assert.Equal({"Melra Cellars", "Web"}, rows(1).Skip(brand).Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub FailedRunStillShowsMainFormAndClosesGeneratingDialog()
+        Dim frm = Start()
+        ' The server drops a connection that has been idle longer than wait_timeout.
+        frm._conn.Execute("SET SESSION wait_timeout = 1", 0)
+        Thread.Sleep(2000)
+        Assert.ThrowsAny(Of Exception)(Sub() RunReport(frm))
+        Assert.False(frm.BackgroundWorker1.IsBusy)
+        Assert.True(frm.Visible)
     End Sub
 
     <Fact>
