@@ -106,8 +106,8 @@ Public Class sSqlStatement
                         vbTab & vbTab & vbTab & "ELSE app.value" & vbNewLine & _
                         vbTab & vbTab & "END) AS 'APPELLATION'" & vbNewLine & _
                         vbTab & ",  (CASE m.type" & vbNewLine & _
-                        vbTab & vbTab & vbTab & "WHEN '7' THEN CAST(multi.custom_alcohol_content AS DECIMAL)" & vbNewLine & _
-                        vbTab & vbTab & vbTab & "ELSE CAST(cwd.custom_alcohol_content AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & "WHEN '7' THEN CAST(multi.custom_alcohol_content AS DECIMAL(10,2))" & vbNewLine & _
+                        vbTab & vbTab & vbTab & "ELSE CAST(cwd.custom_alcohol_content AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & "END) AS 'PCT_ALCOHOL'" & vbNewLine & _
                         vbTab & ",  (CASE m.type" & vbNewLine & _
                         vbTab & vbTab & vbTab & "WHEN '7' THEN multi_vin.value" & vbNewLine & _
@@ -150,9 +150,9 @@ Public Class sSqlStatement
                         vbTab & ",  CAST(" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "(oi.base_price - " & vbNewLine & _
                         vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & vbTab & "(SUM(asi.promotions) - SUM(asi.adjustments)) / SUM(asi.quantity)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & vbTab & "(SUM(asi.promotions) + SUM(asi.adjustments)) / SUM(asi.quantity)" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & ")" & vbNewLine & _
-                        vbTab & vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & "AS 'PRICE_PER_BOTTLE'" & vbNewLine & _
                         vbTab & ",  CAST(" & vbNewLine & _
                         vbTab & vbTab & "IF(food.model_id = m.id," & vbNewLine & _
@@ -160,29 +160,29 @@ Public Class sSqlStatement
                         vbTab & vbTab & vbTab & vbTab & vbTab & "(SUM(asi.promotions) + SUM(asi.adjustments)) / SUM(asi.quantity)" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & ")" & vbNewLine & _
                         vbTab & vbTab & ",'0') " & vbNewLine & _
-                        vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & "AS 'PRICE_FOOD'" & vbNewLine & _
                         vbTab & ",  CAST(IF(food.model_id = m.id, '0'," & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "(oi.base_price - " & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & vbTab & "(SUM(asi.promotions) + SUM(asi.adjustments)) / SUM(asi.quantity)" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & ")" & vbNewLine & _
                         vbTab & vbTab & ") " & vbNewLine & _
-                        vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & "/ CAST(IFNULL(multi_pack.value, 1) AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & "AS 'PRICE_OTHER'" & vbNewLine & _
                         vbTab & ",  CASE s.source" & vbNewLine & _
                         vbTab & vbTab & vbTab & "WHEN 'warehouse' THEN" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "CASE m.type" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & vbTab & "WHEN '7' THEN" & vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(CAST(oi.sales_tax_total AS DECIMAL) / CAST(oi.quantity AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(CAST(oi.sales_tax_total AS DECIMAL(10,2)) / CAST(oi.quantity AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & vbTab & "ELSE" & vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(CAST(oi.sales_tax_total AS DECIMAL) / CAST(oi.quantity AS DECIMAL) * CAST(COUNT(i.inventory_id) AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(CAST(oi.sales_tax_total AS DECIMAL(10,2)) / CAST(oi.quantity AS DECIMAL) * CAST(COUNT(i.inventory_id) AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "END" & vbNewLine & _
                         vbTab & vbTab & vbTab & "ELSE" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "CASE m.type" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & vbTab & "WHEN '7' THEN" & vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(-1 * CAST(oi.sales_tax_total AS DECIMAL) / CAST(oi.quantity AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(-1 * CAST(oi.sales_tax_total AS DECIMAL(10,2)) / CAST(oi.quantity AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & vbTab & "ELSE" & vbNewLine & _
-                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(-1 * CAST(oi.sales_tax_total AS DECIMAL) / CAST(oi.quantity AS DECIMAL) * CAST(COUNT(i.inventory_id) AS DECIMAL) AS DECIMAL)" & vbNewLine & _
+                        vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "CAST(-1 * CAST(oi.sales_tax_total AS DECIMAL(10,2)) / CAST(oi.quantity AS DECIMAL) * CAST(COUNT(i.inventory_id) AS DECIMAL) AS DECIMAL(10,2))" & vbNewLine & _
                         vbTab & vbTab & vbTab & vbTab & "END" & vbNewLine & _
                         vbTab & "   END AS 'PRICE_SALES_TAX'" & vbNewLine & _
                         vbTab & ",  'N' AS 'IS_SAMPLE'" & vbNewLine & _
@@ -193,7 +193,7 @@ Public Class sSqlStatement
                         vbTab & vbTab & "  INNER JOIN zenrolix.order_items oi1" & vbNewLine & _
                         vbTab & vbTab & vbTab & "  ON oh1.order_num = oi1.order_num" & vbNewLine & _
                         vbTab & vbTab & "  WHERE oh1.order_num = oh.order_num" & vbNewLine & _
-                        vbTab & vbTab & "  GROUP BY oh1.order_num) AS DECIMAL) AS DECIMAL) AS 'PRICE_SHIPPING'" & vbNewLine & _
+                        vbTab & vbTab & "  GROUP BY oh1.order_num) AS DECIMAL(10,4)) AS DECIMAL(10,2)) AS 'PRICE_SHIPPING'" & vbNewLine & _
                         vbTab & ",  UCASE(shiptype.type) AS 'CARRIER_CODE'" & vbNewLine & _
                         vbTab & ",  s.tracking_num AS 'TRACKING_NUMBER'" & vbNewLine & _
                         vbTab & ",  ''  AS 'CASE_TYPE'" & vbNewLine & _
@@ -249,7 +249,7 @@ Public Class sSqlStatement
                         vbTab & "ON vin.id = cwd.custom_vintage" & vbNewLine & _
                         "LEFT OUTER JOIN zenrolix.custom_vintage_values multi_vin" & vbNewLine & _
                         vbTab & "ON multi_vin.id = multi.custom_vintage" & vbNewLine & _
-                        "LEFT OUTER JOIN zenrolix.order_item_adjustments adj" & vbNewLine & _
+                        "LEFT OUTER JOIN (SELECT DISTINCT order_item_id FROM zenrolix.order_item_adjustments) adj" & vbNewLine & _
                         vbTab & "ON adj.order_item_id = oi.id" & vbNewLine & _
                         "LEFT OUTER JOIN zenrolix.accounting_summary_item asi" & vbNewLine & _
                         vbTab & "ON asi.assoc_entity_id = oi.id AND asi.assoc_entity = 'order item'" & vbNewLine & _

@@ -118,6 +118,8 @@ Public Class MainFormTests
         Dim pack = Array.IndexOf(header, "PACK")
         Assert.Equal({"1", "2", "3"}, rows.Skip(1).Select(Function(row) row(pack)).OrderBy(Function(value) value))
         Assert.Equal({"9002", "3"}, {rows(3)(0), rows(3)(pack)})
+        Dim prices = {"PCT_ALCOHOL", "PRICE_PER_BOTTLE", "PRICE_OTHER", "PRICE_SALES_TAX", "PRICE_SHIPPING"}
+        Assert.Equal({"13.50", "19.24", "19.24", "4.80", "10.00"}, prices.Select(Function(name) rows(3)(Array.IndexOf(header, name))))
         Assert.Equal(0, frm._conn.State)
 
         ' The connection was closed: the next run asks for the login, and cancelled makes no workbook.
@@ -159,28 +161,33 @@ Public Class MainFormTests
     End Function
 
     ' Two shipments in March 2020: order 9001 ships two units of one item and one of another, order 9002
-    ' three units of one item, all to a contact in OR.
+    ' three units of one item, with cents, a promotion and two adjustment rows, all to a
+    ' contact in OR.
     Private Shared Sub MakeShipments()
         Using conn As New MySqlConnection($"Server=localhost;Database=zenrolix;User ID={USER};Password={PASSWORD}")
             conn.Open()
             Dim sSql = String.Join(";", From key In {"shipments id", "order_data order_num", "contacts id", "states id",
                 "shipment_boxes id", "shipment_box_inventory shipment_box_id", "inventory id", "order_items id",
                 "channels id", "models id", "manufacturers id", "order_item_shipping_details ordered_item_id",
-                "order_shipping_details id"} Let part = key.Split(" "c)
+                "order_shipping_details id", "custom_wine_data model_id", "accounting_summary_item assoc_entity_id",
+                "order_item_adjustments order_item_id"} Let part = key.Split(" "c)
                 Select $"DELETE FROM {part(0)} WHERE {part(1)} BETWEEN 9000 AND 9999") & ";
                 INSERT INTO states VALUES (9001, 'CA'), (9002, 'OR');
                 INSERT INTO contacts VALUES (9001, 'Shop Co', 'Ann', 'Lee', '1 Main St', 'Napa', 9001, '94558', '1980-01-02'),
                     (9002, NULL, 'Bob', 'Ray', '2 Oak Ave', 'Portland', 9002, '97201', '1975-05-06');
-                INSERT INTO order_data VALUES (9001, '2020-03-02 10:00', 9001, 10, 'n'), (9002, '2020-03-03 11:00', 9001, 0, 'n');
+                INSERT INTO order_data VALUES (9001, '2020-03-02 10:00', 9001, 10, 'n'), (9002, '2020-03-03 11:00', 9001, 10, 'n');
                 INSERT INTO channels VALUES (9001, 'Web');
                 INSERT INTO manufacturers VALUES (9001, 'Melra Cellars');
                 INSERT INTO models VALUES (9001, 'Pinot Noir', 'PN18', '1', 9001), (9002, 'Chardonnay', 'CH19', '1', 9001);
                 INSERT INTO order_items VALUES (9101, 9001, 9001, 9001, 20, 2, 1.6), (9102, 9001, 9002, 9001, 30, 1, 2.4),
-                    (9103, 9002, 9001, 9001, 20, 3, 4.8);
+                    (9103, 9002, 9001, 9001, 19.99, 3, 4.8);
                 INSERT INTO inventory VALUES (9201, 9201, 1, 9101, 1.5), (9202, 9202, 1, 9101, 1.5), (9203, 9203, 1, 9102, 1.5),
                     (9204, 9204, 1, 9103, 1.5), (9205, 9205, 1, 9103, 1.5), (9206, 9206, 1, 9103, 1.5);
                 INSERT INTO shipments VALUES (9301, 'order', 9001, 'warehouse', 'shipping address', 'shipped', '2020-03-05 12:00', 'TRK1', NULL),
                     (9302, 'order', 9002, 'warehouse', 'shipping address', 'shipped', '2020-03-06 12:00', 'TRK2', NULL);
+                INSERT INTO custom_wine_data VALUES (9001, '13.5', '1', NULL, NULL, NULL);
+                INSERT INTO accounting_summary_item VALUES ('order item', 9103, 3, 1.50, 0.75);
+                INSERT INTO order_item_adjustments VALUES (9103), (9103);
                 INSERT INTO shipment_boxes VALUES (9401, 9301), (9402, 9302);
                 INSERT INTO shipment_box_inventory VALUES (9401, 9201), (9401, 9202), (9401, 9203), (9402, 9204), (9402, 9205), (9402, 9206);
                 INSERT INTO order_shipping_details VALUES (9501, 9002);
