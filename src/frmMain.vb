@@ -29,7 +29,8 @@ Public Class frmMain
         Dim iCount As Long
 
         Dim StartDate As Date = dtpStartDate.Value
-        Dim EndDate As Date = dtpEndDate.Value
+        ' The end date counts to its last second, so the shipments of that day are in the report.
+        Dim EndDate As Date = dtpEndDate.Value.Date.AddDays(1).AddSeconds(-1)
         Dim IncludeChannel As Boolean = chkIncludeChannel.Checked
 
         Dim sSql As New sSqlStatement(StartDate, EndDate, IncludeChannel)

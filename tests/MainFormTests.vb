@@ -161,7 +161,7 @@ Public Class MainFormTests
     End Function
 
     ' Two shipments in March 2020: order 9001 ships two units of one item and one of another, order 9002
-    ' three units of one item, with cents, a promotion and two adjustment rows, all to a
+    ' three units of one item, on the last day, with cents, a promotion and two adjustment rows, all to a
     ' contact in OR.
     Private Shared Sub MakeShipments()
         Using conn As New MySqlConnection($"Server=localhost;Database=zenrolix;User ID={USER};Password={PASSWORD}")
@@ -184,7 +184,7 @@ Public Class MainFormTests
                 INSERT INTO inventory VALUES (9201, 9201, 1, 9101, 1.5), (9202, 9202, 1, 9101, 1.5), (9203, 9203, 1, 9102, 1.5),
                     (9204, 9204, 1, 9103, 1.5), (9205, 9205, 1, 9103, 1.5), (9206, 9206, 1, 9103, 1.5);
                 INSERT INTO shipments VALUES (9301, 'order', 9001, 'warehouse', 'shipping address', 'shipped', '2020-03-05 12:00', 'TRK1', NULL),
-                    (9302, 'order', 9002, 'warehouse', 'shipping address', 'shipped', '2020-03-06 12:00', 'TRK2', NULL);
+                    (9302, 'order', 9002, 'warehouse', 'shipping address', 'shipped', '2020-03-31 12:00', 'TRK2', NULL);
                 INSERT INTO custom_wine_data VALUES (9001, '13.5', '1', NULL, NULL, NULL);
                 INSERT INTO accounting_summary_item VALUES ('order item', 9103, 3, 1.50, 0.75);
                 INSERT INTO order_item_adjustments VALUES (9103), (9103);
