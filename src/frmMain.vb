@@ -35,7 +35,7 @@ Public Class frmMain
 
         Dim sSql As New sSqlStatement(StartDate, EndDate, IncludeChannel)
 
-        Dim objExcel As New Excel.Application
+        Dim objExcel As Excel.Application
         Dim objExcelBook As Excel.Workbook
         Dim objExcelWorksheet, objOriginalWorksheet As Excel.Worksheet
         ' Try to open the database connection.
@@ -49,6 +49,7 @@ Public Class frmMain
         ' kick off the SQL command and return a recordset.
 
         rs = _conn.Execute(sSql.SqlStatement, iCount)
+        objExcel = New Excel.Application
         objExcelBook = objExcel.Workbooks.Add
         objExcelWorksheet = objExcelBook.Worksheets.Item("Sheet1")
         objExcelWorksheet.Name = "DRADAZO Sales Tax Report"
@@ -79,10 +80,11 @@ Public Class frmMain
                                                 objExcelWorksheet.UsedRange, , _
                                                 Excel.XlYesNoGuess.xlYes).Name = "Data"
         ' Seeding 1 and 2 lets AutoFill continue the series 3, 4, ... down to the last used row,
-        ' overwriting whatever the query returned in this column.
-        objExcelWorksheet.Cells(2, SEQUENCE_COLUMN).value = 1
-        objExcelWorksheet.Cells(3, SEQUENCE_COLUMN).value = 2
-        objExcelWorksheet.Range( _
+        ' overwriting whatever the query returned in this column. Only rows that the query filled
+        ' are numbered.
+        If objExcelWorksheet.UsedRange.Rows.Count > 1 Then objExcelWorksheet.Cells(2, SEQUENCE_COLUMN).value = 1
+        If objExcelWorksheet.UsedRange.Rows.Count > 2 Then objExcelWorksheet.Cells(3, SEQUENCE_COLUMN).value = 2
+        If objExcelWorksheet.UsedRange.Rows.Count > 2 Then objExcelWorksheet.Range( _
                     objExcelWorksheet.Cells(2, SEQUENCE_COLUMN).address & ":" & _
                     objExcelWorksheet.Cells(3, SEQUENCE_COLUMN).address _
                 ).AutoFill( _
