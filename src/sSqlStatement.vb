@@ -6,7 +6,7 @@
 Public Class sSqlStatement
 
     Private _sSqlStatement As String = ""
-    Private _bIncludeChannel As Object
+    Private _bIncludeChannel As Boolean
 
     Public Property SqlStatement As String
         Get
@@ -23,7 +23,7 @@ Public Class sSqlStatement
     ''' </summary>
     Public Property IncludeChannel As Boolean
         Get
-            Return CBool(_bIncludeChannel)
+            Return _bIncludeChannel
         End Get
         Set(ByVal value As Boolean)
             _bIncludeChannel = value
