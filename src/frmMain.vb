@@ -25,7 +25,7 @@ Public Class frmMain
 
     Private Sub Generate()
 
-        Dim rs As New ADODB.Recordset
+        Dim rs As ADODB.Recordset
         Dim iCount As Long
 
         Dim StartDate As Date = dtpStartDate.Value
