@@ -4,7 +4,7 @@ Public Class frmLogin
         frmMain._sUser = txtUser.Text
         frmMain._sPassword = txtPassword.Text
         ' A second login (also as another user) replaces the open connection.
-        If frmMain._conn.State = 1 Then frmMain._conn.Close()
+        If frmMain._conn.State = ADODB.ObjectStateEnum.adStateOpen Then frmMain._conn.Close()
         Try
             frmMain._conn.Open(My.Settings.ConnectionString, frmMain._sUser, frmMain._sPassword)
         Catch ex As Exception

@@ -39,11 +39,10 @@ Public Class frmMain
         Dim objExcelBook As Excel.Workbook
         Dim objExcelWorksheet, objOriginalWorksheet As Excel.Worksheet
         ' Try to open the database connection.
-        If _conn.State <> 1 Then
+        If _conn.State <> ADODB.ObjectStateEnum.adStateOpen Then
             frmLogin.ShowDialog()
-            ' State 1 is adStateOpen; if the login dialog did not open the connection, no workbook
-            ' is created.
-            If _conn.State <> 1 Then Exit Sub
+            ' If the login dialog did not open the connection, no workbook is created.
+            If _conn.State <> ADODB.ObjectStateEnum.adStateOpen Then Exit Sub
         End If
 
         ' kick off the SQL command and return a recordset.

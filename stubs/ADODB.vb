@@ -6,13 +6,17 @@ Imports MySqlConnector
 
 Namespace ADODB
 
+    Public Enum ObjectStateEnum
+        adStateClosed = 0
+        adStateOpen = 1
+    End Enum
+
     Public Class Connection
         Private _conn As MySqlConnection
 
-        ''' <summary>1 (adStateOpen) when open, 0 (adStateClosed) when not.</summary>
         Public ReadOnly Property State As Integer
             Get
-                Return If(_conn IsNot Nothing AndAlso _conn.State = Data.ConnectionState.Open, 1, 0)
+                Return If(_conn IsNot Nothing AndAlso _conn.State = Data.ConnectionState.Open, ObjectStateEnum.adStateOpen, ObjectStateEnum.adStateClosed)
             End Get
         End Property
 

@@ -78,7 +78,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub StartLogsInAndCoversLastMonth()
         Dim frm = Start()
-        Assert.Equal(1, frm._conn.State)
+        Assert.Equal(Of Integer)(ADODB.ObjectStateEnum.adStateOpen, frm._conn.State)
         Assert.Equal(USER, frm.lblUser.Text)
         Assert.Equal(PASSWORD, frm._sPassword)
         Dim firstOfThisMonth = New Date(Date.Today.Year, Date.Today.Month, 1)
@@ -100,7 +100,7 @@ Public Class MainFormTests
         ' A click on "Not Logged In" opens the dialog again.
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.lblUser, {EventArgs.Empty})
         Assert.Contains("Access denied", sMessage)
-        Assert.Equal(0, frm._conn.State)
+        Assert.Equal(Of Integer)(ADODB.ObjectStateEnum.adStateClosed, frm._conn.State)
         Assert.Equal("Not Logged In", frm.lblUser.Text)
     End Sub
 
@@ -120,7 +120,7 @@ Public Class MainFormTests
         Assert.Equal({"9002", "3"}, {rows(3)(0), rows(3)(pack)})
         Dim prices = {"PCT_ALCOHOL", "PRICE_PER_BOTTLE", "PRICE_OTHER", "PRICE_SALES_TAX", "PRICE_SHIPPING"}
         Assert.Equal({"13.50", "19.24", "19.24", "4.80", "10.00"}, prices.Select(Function(name) rows(3)(Array.IndexOf(header, name))))
-        Assert.Equal(0, frm._conn.State)
+        Assert.Equal(Of Integer)(ADODB.ObjectStateEnum.adStateClosed, frm._conn.State)
 
         ' The connection was closed: the next run asks for the login, and cancelled makes no workbook.
         File.Delete("DRADAZO Sales Tax Report.csv")
